@@ -107,7 +107,7 @@ Public Module ModCatalog
 
             If PLoc > 0 Then
                 PLoc = InStr(PLoc + 1, TraceData, "=", vbTextCompare) + 1
-                PEnd = InStr(PLoc, TraceData, vbCr)
+                PEnd = InStr(CInt(PLoc), TraceData, vbCr)
 
                 ' An empty value leaves Result empty, so only the units are returned.
                 If PEnd > PLoc Then

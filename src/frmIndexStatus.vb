@@ -77,18 +77,18 @@ Public Class frmIndexStatus
         RegKey = CurrentUser.CreateSubKey("Software\AMST\CurrentApp")
         RegKey = CurrentUser.OpenSubKey("Software\AMST\CurrentApp", False)
 
-        DefaultTime = TimeSerial(1, 0, 0)
+        DefaultTime = Today + TimeSerial(1, 0, 0).TimeOfDay
         DefaultSetting = "False, " & DefaultTime.ToShortTimeString
 
         Dim ThisSetting() As String                                'array for parsing settings
         Dim ex1, ex2, ex3, ex4, ex5, ex6, ex7 As Exception
         ' Each day is stored as "<checked>, <time>", e.g. "False, 1:00 AM". Part 0 converts to
-        ' Boolean; part 1 keeps its leading space. If it is missing or unparsable, the Catch falls
+        ' Boolean; part 1 is trimmed of its leading space. If it is missing or unparsable, the Catch falls
         ' back to 1 am.
         ThisSetting = RegKey.GetValue("Sunday", DefaultSetting).split(",")
         chkSunday.Checked = ThisSetting(0)
         Try
-            TimeSunday.Text = ThisSetting(1)
+            TimeSunday.Text = ThisSetting(1).Trim
         Catch ex1
             TimeSunday.Value = DefaultTime
         End Try
@@ -96,7 +96,7 @@ Public Class frmIndexStatus
         ThisSetting = RegKey.GetValue("Monday", DefaultSetting).split(",")
         chkMonday.Checked = ThisSetting(0)
         Try
-            TimeMonday.Text = ThisSetting(1)
+            TimeMonday.Text = ThisSetting(1).Trim
         Catch ex2
             TimeMonday.Value = DefaultTime
         End Try
@@ -104,7 +104,7 @@ Public Class frmIndexStatus
         ThisSetting = RegKey.GetValue("Tuesday", DefaultSetting).split(",")
         chkTuesday.Checked = ThisSetting(0)
         Try
-            TimeTuesday.Text = ThisSetting(1)
+            TimeTuesday.Text = ThisSetting(1).Trim
         Catch ex3
             TimeTuesday.Value = DefaultTime
         End Try
@@ -112,7 +112,7 @@ Public Class frmIndexStatus
         ThisSetting = RegKey.GetValue("Wednesday", DefaultSetting).split(",")
         chkWednesday.Checked = ThisSetting(0)
         Try
-            TimeWednesday.Text = ThisSetting(1)
+            TimeWednesday.Text = ThisSetting(1).Trim
         Catch ex4
             TimeWednesday.Value = DefaultTime
         End Try
@@ -120,7 +120,7 @@ Public Class frmIndexStatus
         ThisSetting = RegKey.GetValue("Thursday", DefaultSetting).split(",")
         chkThursday.Checked = ThisSetting(0)
         Try
-            TimeThursday.Text = ThisSetting(1)
+            TimeThursday.Text = ThisSetting(1).Trim
         Catch ex5
             TimeThursday.Value = DefaultTime
         End Try
@@ -128,7 +128,7 @@ Public Class frmIndexStatus
         ThisSetting = RegKey.GetValue("Friday", DefaultSetting).split(",")
         chkFriday.Checked = ThisSetting(0)
         Try
-            TimeFriday.Text = ThisSetting(1)
+            TimeFriday.Text = ThisSetting(1).Trim
         Catch ex6
             TimeFriday.Value = DefaultTime
         End Try
@@ -136,7 +136,7 @@ Public Class frmIndexStatus
         ThisSetting = RegKey.GetValue("Saturday", DefaultSetting).split(",")
         chkSaturday.Checked = ThisSetting(0)
         Try
-            TimeSaturday.Text = ThisSetting(1)
+            TimeSaturday.Text = ThisSetting(1).Trim
         Catch ex7
             TimeSaturday.Value = DefaultTime
         End Try
