@@ -107,10 +107,13 @@ Namespace TraceIndexer
         End Sub
 
         Private Sub IndexFile(ByVal TraceFile As String)
-            Dim TypeIndex As Integer = FindType(TraceFile)
+            Dim TypeIndex As Integer
             Dim TimeStamp As String = ""
             Dim Command As OleDb.OleDbCommand
 
+            ' The module's path helpers split at "\", which a path off Windows may lack.
+            TraceFile = Replace(TraceFile, "/", "\")
+            TypeIndex = FindType(TraceFile)
             If TypeIndex < 0 Then Exit Sub
             Command = New OleDb.OleDbCommand("INSERT INTO Traces (FileName, FilePath, FileType, FileSize, FileDate, Thumbnail) VALUES (?, ?, ?, ?, ?, ?)", MyOleDBConnection)
             Command.Parameters.AddWithValue("FileName", NoPath(TraceFile))
@@ -187,7 +190,7 @@ Namespace TraceIndexer
 
         Private Sub WriteLog(ByVal Text As String)
             Try
-                IO.File.AppendAllText(LogFile, Text & vbCrLf)
+                IO.File.AppendAllText(LogFile, Text & Environment.NewLine)
             Catch
             End Try
         End Sub
