@@ -61,7 +61,7 @@ Namespace TraceIndexer
 
             If Not IO.File.Exists(DbPath) Then Return "No database yet: " & DbPath
 
-            IndexSummary = vbTab & "Type" & vbTab & "Files" & vbTab & "Bytes" & vbCrLf
+            IndexSummary = ""
             Try
                 Connection.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DbPath
                 Connection.Open()
