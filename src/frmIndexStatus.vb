@@ -74,7 +74,7 @@ Public Class frmIndexStatus
 
         ' Creating the key first means the read-only open below, and the writable open in
         ' SavePreferences, never find it missing.
-        RegKey = CurrentUser.CreateSubKey("Software\AMST\CurrentApp")
+        CurrentUser.CreateSubKey("Software\AMST\CurrentApp").Close()
         RegKey = CurrentUser.OpenSubKey("Software\AMST\CurrentApp", False)
 
         DefaultTime = Today + TimeSerial(1, 0, 0).TimeOfDay
@@ -315,6 +315,8 @@ Public Class frmIndexStatus
         If IamIndexing = False Then
             IamIndexing = True
             IndexThread = New Thread(IndexDelegate)
+            ' A background thread, so Exit during a run ends the program.
+            IndexThread.IsBackground = True
             ' Runs below normal priority so a long scan does not compete with foreground work.
             IndexThread.Priority = ThreadPriority.BelowNormal
             IndexThread.Start()
@@ -332,7 +334,8 @@ Public Class frmIndexStatus
         SetButtonState(False)
         MyIndexer.IndexThumbnails = IndexThumbs
         IndexTime = MyIndexer.NewIndex(txtRootFolder.Text, FilePath)
-        NotifyTimer.Enabled = True
+        ' Restarted on the UI thread, whose message loop delivers its Tick.
+        Me.Invoke(New MethodInvoker(AddressOf NotifyTimer.Start))
         SetButtonState(True)
         'convert and display time
         Dim strTime As String = Strings.Format(IndexTime \ 3600, "#0:") & Strings.Format((IndexTime \ 60) Mod 60, "00:") & Strings.Format(IndexTime Mod 60, "00")

@@ -55,9 +55,12 @@ Public Class SettingsTests
         Dim Root As String = MakeTree()
         Dim Form As frmIndexStatus = Schedule(Root, True, Today.AddSeconds(1))
         Assert.True(WaitFor(Function() Status(Form).StartsWith("Indexing complete.")), Status(Form))
+        Dim Ticks As Integer
+        AddHandler Form.NotifyTimer.Tick, Sub() Ticks += 1
         WaitFor(Function() False, 1)
         Form.Dispose()
 
+        Assert.True(Ticks > 0, "the schedule stopped after the run")
         Assert.Equal(1, IO.File.ReadAllLines(LogFile).Count(Function(Line) Line.EndsWith("Indexing started: " & Root)))
         Assert.Equal(3, Rows(FilePath).Count)
     End Sub
