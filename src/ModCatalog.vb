@@ -161,8 +161,7 @@ Public Module ModCatalog
     Public Sub SetStops(ByVal TheBox As System.Windows.Forms.TextBox)
         ' There are 16 stops in dialog template units: the first is at 200, then one every 60.
         Dim aTabs() As Integer = {200, 260, 320, 380, 440, 500, 560, 620, 680, 740, 800, 860, 920, 980, 1040, 1100}
-        Dim ret As Integer
-        ret = SetTabStops(TheBox.Handle, EM_SETTABSTOPS, aTabs.Length, aTabs(0))
+        SetTabStops(TheBox.Handle, EM_SETTABSTOPS, aTabs.Length, aTabs(0))
     End Sub
 
 End Module

@@ -22,12 +22,11 @@ Public Class frmAbout
     Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Rebuilt at load as three lines, replacing the designer caption.
         lblCaption.Text = "MST Catalog - Measurement Database" & vbCrLf
-        lblCaption.Text &= "Version: " & System.Windows.Forms.Application.ProductVersion.ToString & vbCrLf
+        lblCaption.Text &= "Version: " & System.Windows.Forms.Application.ProductVersion & vbCrLf
         lblCaption.Text &= "A component of Rendalor Master Software Tools"
     End Sub
 
     Public Sub SetSummary(ByVal Summary As String)
-        Dim TabCount As Integer
         ' Three ascending stops line up the summary's tab-separated columns.
         Dim arrTabs(2) As Integer
         arrTabs(0) = 20
@@ -35,7 +34,7 @@ Public Class frmAbout
         arrTabs(2) = 140
         ' Passes the first element so all three stops reach the call; reading Handle creates the
         ' box's window even before the form is shown.
-        TabCount = SetTabStops(Me.txtAbout.Handle, 203, arrTabs.Length, arrTabs(0))
+        SetTabStops(Me.txtAbout.Handle, EM_SETTABSTOPS, arrTabs.Length, arrTabs(0))
         txtAbout.Text = Summary
     End Sub
 End Class
