@@ -81,7 +81,6 @@ Public Class frmIndexStatus
         DefaultSetting = "False, " & DefaultTime.ToShortTimeString
 
         Dim ThisSetting() As String                                'array for parsing settings
-        Dim ex1, ex2, ex3, ex4, ex5, ex6, ex7 As Exception
         ' Each day is stored as "<checked>, <time>", e.g. "False, 1:00 AM". Part 0 converts to
         ' Boolean; part 1 is trimmed of its leading space. If it is missing or unparsable, the Catch falls
         ' back to 1 am.
@@ -89,7 +88,7 @@ Public Class frmIndexStatus
         chkSunday.Checked = ThisSetting(0)
         Try
             TimeSunday.Text = ThisSetting(1).Trim
-        Catch ex1
+        Catch
             TimeSunday.Value = DefaultTime
         End Try
 
@@ -97,7 +96,7 @@ Public Class frmIndexStatus
         chkMonday.Checked = ThisSetting(0)
         Try
             TimeMonday.Text = ThisSetting(1).Trim
-        Catch ex2
+        Catch
             TimeMonday.Value = DefaultTime
         End Try
 
@@ -105,7 +104,7 @@ Public Class frmIndexStatus
         chkTuesday.Checked = ThisSetting(0)
         Try
             TimeTuesday.Text = ThisSetting(1).Trim
-        Catch ex3
+        Catch
             TimeTuesday.Value = DefaultTime
         End Try
 
@@ -113,7 +112,7 @@ Public Class frmIndexStatus
         chkWednesday.Checked = ThisSetting(0)
         Try
             TimeWednesday.Text = ThisSetting(1).Trim
-        Catch ex4
+        Catch
             TimeWednesday.Value = DefaultTime
         End Try
 
@@ -121,7 +120,7 @@ Public Class frmIndexStatus
         chkThursday.Checked = ThisSetting(0)
         Try
             TimeThursday.Text = ThisSetting(1).Trim
-        Catch ex5
+        Catch
             TimeThursday.Value = DefaultTime
         End Try
 
@@ -129,7 +128,7 @@ Public Class frmIndexStatus
         chkFriday.Checked = ThisSetting(0)
         Try
             TimeFriday.Text = ThisSetting(1).Trim
-        Catch ex6
+        Catch
             TimeFriday.Value = DefaultTime
         End Try
 
@@ -137,7 +136,7 @@ Public Class frmIndexStatus
         chkSaturday.Checked = ThisSetting(0)
         Try
             TimeSaturday.Text = ThisSetting(1).Trim
-        Catch ex7
+        Catch
             TimeSaturday.Value = DefaultTime
         End Try
 
@@ -204,8 +203,6 @@ Public Class frmIndexStatus
     End Sub
 
     Private Sub NotifyTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NotifyTimer.Tick
-
-        Dim LastIndexed As Date = MyIndexer.LastIndexed
 
         'for each checked item in schedule then go ahead and Index
         If chkSunday.Checked Then
