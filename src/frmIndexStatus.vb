@@ -152,31 +152,31 @@ Public Class frmIndexStatus
 
     Private Sub SavePreferences()
 
-        Dim sArr As String
+        Dim Setting As String
         Dim RegKey As Microsoft.Win32.RegistryKey
 
         RegKey = CurrentUser.OpenSubKey("Software\AMST\CurrentApp", True)
 
-        sArr = chkSunday.Checked.ToString & ", " & TimeSunday.Text
-        RegKey.SetValue("Sunday", sArr)
+        Setting = chkSunday.Checked.ToString & ", " & TimeSunday.Text
+        RegKey.SetValue("Sunday", Setting)
 
-        sArr = chkMonday.Checked.ToString & ", " & TimeMonday.Text
-        RegKey.SetValue("Monday", sArr)
+        Setting = chkMonday.Checked.ToString & ", " & TimeMonday.Text
+        RegKey.SetValue("Monday", Setting)
 
-        sArr = chkTuesday.Checked.ToString & ", " & TimeTuesday.Text
-        RegKey.SetValue("Tuesday", sArr)
+        Setting = chkTuesday.Checked.ToString & ", " & TimeTuesday.Text
+        RegKey.SetValue("Tuesday", Setting)
 
-        sArr = chkWednesday.Checked.ToString & ", " & TimeWednesday.Text
-        RegKey.SetValue("Wednesday", sArr)
+        Setting = chkWednesday.Checked.ToString & ", " & TimeWednesday.Text
+        RegKey.SetValue("Wednesday", Setting)
 
-        sArr = chkThursday.Checked.ToString & ", " & TimeThursday.Text
-        RegKey.SetValue("Thursday", sArr)
+        Setting = chkThursday.Checked.ToString & ", " & TimeThursday.Text
+        RegKey.SetValue("Thursday", Setting)
 
-        sArr = chkFriday.Checked.ToString & ", " & TimeFriday.Text
-        RegKey.SetValue("Friday", sArr)
+        Setting = chkFriday.Checked.ToString & ", " & TimeFriday.Text
+        RegKey.SetValue("Friday", Setting)
 
-        sArr = chkSaturday.Checked.ToString & ", " & TimeSaturday.Text
-        RegKey.SetValue("Saturday", sArr)
+        Setting = chkSaturday.Checked.ToString & ", " & TimeSaturday.Text
+        RegKey.SetValue("Saturday", Setting)
 
         IndexThumbs = chkIndexThumbs.Checked
         RegKey.SetValue("IndexThumbnails", IndexThumbs)
